@@ -30,10 +30,11 @@ typedef struct session {
 static session *sessions;
 static int last_id;
 
-static session *find(int id) {
-  session *s = sessions;
-  while (s && s->id != id) s = s->next;
-  return s;
+/* The link that points at session id, or at the list's end when there is none. */
+static session **find(int id) {
+  session **p = &sessions;
+  while (*p && (*p)->id != id) p = &(*p)->next;
+  return p;
 }
 
 int oakBegin(void) {
@@ -50,9 +51,8 @@ int oakBegin(void) {
 }
 
 void oakEnd(int id) {
-  session **p = &sessions, *s;
-  while (*p && (*p)->id != id) p = &(*p)->next;
-  if (!(s = *p)) return;
+  session **p = find(id), *s = *p;
+  if (!s) return;
   *p = s->next;
   for (int i = 0; i < s->ninputs; i++) free(s->inputs[i]);
   free(s->inputs);
@@ -61,7 +61,7 @@ void oakEnd(int id) {
 }
 
 int oakSetOption(int id, int code, int n1, int n2, const char *s1, const char *s2) {
-  session *s = find(id);
+  session *s = *find(id);
   char **inputs;
   if (!s) return 0;
   switch (code) {
@@ -157,7 +157,7 @@ static int write_jpeg(session *s, int width, int height) {
 }
 
 int oakExport(int id) {
-  session *s = find(id);
+  session *s = *find(id);
   int pages = 0, n, width, height;
   if (!s || !s->output || !s->ninputs) return 0;
   for (int i = 0; i < s->ninputs; i++) {
