@@ -95,9 +95,8 @@ static int count_pages(const char *name) {
   return pages ? pages : 1;
 }
 
-static int write_tiff(session *s, int width, int height, int pages) {
-  int bilevel = s->depth == 1, rows = s->pages_mode == -1 ? height : height * pages;
-  int images = s->pages_mode == -1 ? pages : 1;
+static int write_tiff(session *s, int width, int rows, int images) {
+  int bilevel = s->depth == 1;
   tsize_t size = bilevel ? (width + 7) / 8 : width * 3;
   unsigned char *row = malloc(size);
   TIFF *tif = TIFFOpen(s->output, "w");
@@ -166,7 +165,9 @@ int oakExport(int id) {
   }
   width = s->xdpi * 17 / 2;
   height = s->ydpi * 11;
-  if (s->format == OAK_FILE_TIF) return write_tiff(s, width, height, pages);
+  /* With n2 -1 a TIFF gets one page per directory; otherwise all pages stand one below another. */
+  if (s->format == OAK_FILE_TIF && s->pages_mode == -1) return write_tiff(s, width, height, pages);
+  if (s->format == OAK_FILE_TIF) return write_tiff(s, width, height * pages, 1);
   if (s->format == OAK_FILE_JPG) return write_jpeg(s, width, height * pages);
   return 0;
 }
