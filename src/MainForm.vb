@@ -98,8 +98,7 @@ Public Class MainForm
       res_y = 150
 
       oakSetOption(ID, OAK_Set_DPI, res_x, res_y, 0, 0)
-      ' 5 is OAK_COMPRESSION_LZW.
-      nCompression = 5
+      nCompression = OAK_COMPRESSION_LZW
 
       oakSetOption(ID, OAK_Set_Compression, nCompression, 0, 0, 0)
       ' Paths are relative to the working directory, not the executable folder; all three inputs
@@ -130,9 +129,8 @@ Public Class MainForm
       oakSetOption(ID, OAK_Set_DPI, res_x, res_y, 0, 0)
       ' Group 4 compression works only on 1-bit images, so colour depth is set to oak_color_1
       ' first.
-      oakSetOption(ID, OAK_Set_ColorDepth, 1, 0, 0, 0)
-      ' 4 is OAK_COMPRESSION_G4.
-      nCompression = 4
+      oakSetOption(ID, OAK_Set_ColorDepth, oak_color_1, 0, 0, 0)
+      nCompression = OAK_COMPRESSION_G4
 
       oakSetOption(ID, OAK_Set_Compression, nCompression, 0, 0, 0)
       oakSetOption(ID, OAK_Set_Input, 0, 0, "./pcl_files/test1.pcl", 0)
